@@ -25,6 +25,7 @@ Public Class Form1
         ClearStick2()
         Refresh()
         Me.Opacity = 1
+        EventsAreEnabled = True
     End Sub
 
     ' --------------------------------------------------------------------------------

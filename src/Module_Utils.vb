@@ -8,7 +8,7 @@ Module Module_Utils
 
   Public Sub SaveImage(ByVal img As Image, ByVal filename As String, ByVal extension As String, ByVal Quality As Integer)
     extension = LCase(extension)
-    filename = RemoveExtension(filename)
+    filename = Module_SaveLoad.RemoveExtension(filename)
     filename = filename & "." & extension
 
     If img Is Nothing Then Exit Sub
@@ -63,7 +63,7 @@ Module Module_Utils
   Friend Sub SaveImage_(ByVal FileName As String, ByVal cnt As Control)
     Dim img As Image = GetImage(cnt)
     Dim dlg As New SaveFileDialog
-    dlg.Filter = "Portable network graphics (*.png)|*png|JPEG image (*.jpg)|*.jpg"
+    dlg.Filter = "Portable network graphics (*.png)|*.png|JPEG image (*.jpg)|*.jpg"
     dlg.FileName = ValidFilename(FileName)
     If dlg.ShowDialog <> Windows.Forms.DialogResult.OK Then Exit Sub
     SaveImage(img, dlg.FileName, If(dlg.FilterIndex = 2, "jpg", "png"), 100)
