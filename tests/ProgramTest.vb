@@ -30,21 +30,19 @@ Public MustInherit Class ProgramTest
   End Sub
 
   Protected Shared Function TraceIsBlank(ByVal pic As PictureBox) As Boolean
-    Dim bmp As Bitmap = CType(pic.Image, Bitmap)
-    For x As Integer = 0 To bmp.Width - 1
-      For y As Integer = 0 To bmp.Height - 1
-        If bmp.GetPixel(x, y).ToArgb() <> pic.BackColor.ToArgb() Then Return False
-      Next
-    Next
-    Return True
+    Return Not DrawnIn(pic, New Rectangle(Point.Empty, pic.Image.Size))
   End Function
 
   ' Whether the trace passes near the stick position (h, v), in axis units.
   Protected Shared Function Drawn(ByVal pic As PictureBox, ByVal h As Integer, ByVal v As Integer) As Boolean
+    Dim cx As Integer = CInt(h * pic.Image.Width / 65536), cy As Integer = CInt(v * pic.Image.Height / 65536)
+    Return DrawnIn(pic, New Rectangle(cx - 2, cy - 2, 5, 5))
+  End Function
+
+  Private Shared Function DrawnIn(ByVal pic As PictureBox, ByVal area As Rectangle) As Boolean
     Dim bmp As Bitmap = CType(pic.Image, Bitmap)
-    Dim cx As Integer = CInt(h * bmp.Width / 65536), cy As Integer = CInt(v * bmp.Height / 65536)
-    For x As Integer = cx - 2 To cx + 2
-      For y As Integer = cy - 2 To cy + 2
+    For x As Integer = area.Left To area.Right - 1
+      For y As Integer = area.Top To area.Bottom - 1
         If bmp.GetPixel(x, y).ToArgb() <> pic.BackColor.ToArgb() Then Return True
       Next
     Next
