@@ -68,6 +68,7 @@ Public Class Form1
                                     System.Drawing.Drawing2D.LinearGradientMode.Vertical)
 
         e.Graphics.FillRectangle(gr, r)
+        gr.Dispose()
     End Sub
 
     ' --------------------------------------------------------------------------------
@@ -166,6 +167,7 @@ Public Class Form1
         ' Filling with the control's BackColor makes the cleared bitmap match the empty
         ' PictureBox.
         g.Clear(PictureBox1.BackColor)
+        g.Dispose()
         PictureBox1.Invalidate()
         Joy_ClearDeadZones1()
     End Sub
@@ -174,6 +176,7 @@ Public Class Form1
         ' clear the bitmap
         Dim g As Graphics = Graphics.FromImage(PictureBox2.Image)
         g.Clear(PictureBox2.BackColor)
+        g.Dispose()
         PictureBox2.Invalidate()
         Joy_ClearDeadZones2()
     End Sub

@@ -16,6 +16,7 @@ Module Module_Joystick
   '
   Friend Sub Joy_Open()
     '''''''''''''''''''''''''''''''''
+    JoyClose()
     Dim AllDevices As DeviceList = Manager.GetDevices(DeviceClass.GameControl, EnumDevicesFlags.AttachedOnly)
     If AllDevices.Count > 0 Then
       For Each DeviceInstance As DeviceInstance In AllDevices
@@ -38,6 +39,7 @@ Module Module_Joystick
     '''''''''''''''''''''''''''''''''
     If DEV Is Nothing Then Exit Sub
     DEV.Unacquire()
+    DEV.Dispose()
     DEV = Nothing
   End Sub
 
@@ -226,7 +228,11 @@ Module Module_Joystick
     '''''''''''''''''''''''''''''
     x *= pic.Image.Width / 65536.0F
     y *= pic.Image.Height / 65536.0F
-    If ox >= 0 Then Graphics.FromImage(pic.Image).DrawLine(p, ox, oy, x, y)
+    If ox >= 0 Then
+      Using g As Graphics = Graphics.FromImage(pic.Image)
+        g.DrawLine(p, ox, oy, x, y)
+      End Using
+    End If
     ox = x
     oy = y
     pic.Invalidate()

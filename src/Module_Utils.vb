@@ -21,9 +21,9 @@ Module Module_Utils
         Dim encp As EncoderParameters
         Dim encpp As EncoderParameter
 
-        ' This line does the trick of higher quality
+        ' The caller's quality, up to 100 for the highest, goes to the JPEG encoder
         encp = New EncoderParameters(1)
-        encpp = New EncoderParameter(Encoder.Quality, 100L)
+        encpp = New EncoderParameter(Encoder.Quality, CLng(Quality))
         encp.Param(0) = encpp
 
         ' Pass the updated encp variable to the Save function
@@ -61,12 +61,12 @@ Module Module_Utils
 
 
   Friend Sub SaveImage_(ByVal FileName As String, ByVal cnt As Control)
-    Dim img As Image = GetImage(cnt)
-    Dim dlg As New SaveFileDialog
-    dlg.Filter = "Portable network graphics (*.png)|*.png|JPEG image (*.jpg)|*.jpg"
-    dlg.FileName = ValidFilename(FileName)
-    If dlg.ShowDialog <> Windows.Forms.DialogResult.OK Then Exit Sub
-    SaveImage(img, dlg.FileName, If(dlg.FilterIndex = 2, "jpg", "png"), 100)
+    Using img As Image = GetImage(cnt), dlg As New SaveFileDialog
+      dlg.Filter = "Portable network graphics (*.png)|*.png|JPEG image (*.jpg)|*.jpg"
+      dlg.FileName = ValidFilename(FileName)
+      If dlg.ShowDialog <> Windows.Forms.DialogResult.OK Then Exit Sub
+      SaveImage(img, dlg.FileName, If(dlg.FilterIndex = 2, "jpg", "png"), 100)
+    End Using
   End Sub
   Friend Function GetImage(ByVal cnt As Control) As Bitmap
     Dim sz As Size = cnt.Size

@@ -142,6 +142,10 @@ Namespace Microsoft.DirectX.DirectInput
     Public Sub Unacquire()
     End Sub
 
+    ' Nothing is held open: the file is read at each poll.
+    Public Sub Dispose()
+    End Sub
+
     Public ReadOnly Property CurrentJoystickState As JoystickState
       Get
         Return JoystickState.Read(ReadFile())
