@@ -11,7 +11,6 @@ Public MustInherit Class ProgramTest
   Protected Sub New()
     Environment.SetEnvironmentVariable("DIRECTINPUT_JOYSTICK", ControllerFile)
     IO.File.Delete(IniFile)
-    JoyClose()
   End Sub
 
   Protected Sub WriteController(ByVal ParamArray lines() As String)
