@@ -18,13 +18,10 @@ Module Module_Utils
 
       If extension = "jpg" Then
         Dim enc As ImageCodecInfo() = ImageCodecInfo.GetImageEncoders()
-        Dim encp As EncoderParameters
-        Dim encpp As EncoderParameter
 
         ' The caller's quality, up to 100 for the highest, goes to the JPEG encoder
-        encp = New EncoderParameters(1)
-        encpp = New EncoderParameter(Encoder.Quality, CLng(Quality))
-        encp.Param(0) = encpp
+        Dim encp As New EncoderParameters(1)
+        encp.Param(0) = New EncoderParameter(Encoder.Quality, Quality)
 
         ' Pass the updated encp variable to the Save function
         img.Save(filename, enc(1), encp)
